@@ -456,7 +456,7 @@ Partial Class Form1
         Me.bfFolder.Caption = "Specify the location to install DotNetNuke"
         Me.bfFolder.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.bfFolder.CaptionForeColor = System.Drawing.SystemColors.ControlText
-        Me.bfFolder.CaptionStyle = BrowseField.BrowseField.CaptionStyles.Above
+        Me.bfFolder.CaptionStyle = BrowseField.BrowseField.CaptionStyles.Top
         Me.bfFolder.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.bfFolder.FileDialogTitle = "Locate the DotNetNuke Installation Folder"
         Me.bfFolder.FolderDialogDescription = "Locate the DotNetNuke Installation Folder"
@@ -529,7 +529,7 @@ Partial Class Form1
         Me.bfFileName.Caption = "DotNetNuke Zip File Location:"
         Me.bfFileName.CaptionFont = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.bfFileName.CaptionForeColor = System.Drawing.SystemColors.ControlText
-        Me.bfFileName.CaptionStyle = BrowseField.BrowseField.CaptionStyles.Above
+        Me.bfFileName.CaptionStyle = BrowseField.BrowseField.CaptionStyles.Top
         Me.bfFileName.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal
         Me.bfFileName.FileDialogFilter = "Zip files (*.zip)|*.zip"
         Me.bfFileName.FileDialogTitle = "Locate DotNetNuke Zip File"
