@@ -13,6 +13,69 @@ Public Module Wizard
         Return f.Wizard1.Controls.OfType(Of Button)().First(Function(b) b.Text.Contains("Next") OrElse b.Text.Contains("Finish"))
     End Function
 
+    ' Waits, pumping messages, until the condition holds; False after ten seconds.
+    Public Function WaitFor(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim until As Date = Now.AddSeconds(10)
+        Do Until condition()
+            If Now > until Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ' A new empty folder for one test.
+    Public Function NewFolder() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "nukeleus-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ' A package zip as the wizard expects one: DotNetNuke.sln at the root, config files, a
+    ' subfolder, and an entry that climbs out of the install folder.
+    Public Function PackageZip(ByVal withSolution As Boolean) As String
+        Dim zipPath As String = Path.Combine(NewFolder(), "package.zip")
+        Dim entries As New Dictionary(Of String, String) From {
+            {"Web.Config", "<add key=""SiteSqlServer"" value=""Server=(local);Database=DotNetNuke;uid=;pwd=;"" />"},
+            {"DotNetNuke.vbproj.webinfo", "<Web URLPath = ""http://localhost/DotNetNuke/DotNetNuke.vbproj"" />"},
+            {"bin/", Nothing},
+            {"bin/DotNetNuke.dll", "binary"},
+            {"../escape.txt", "outside"}}
+        If withSolution Then entries.Add("DotNetNuke.sln", "Project(""http://localhost/DotNetNuke/DotNetNuke.vbproj"")")
+        Using archive As New ZipArchive(File.Create(zipPath), ZipArchiveMode.Create)
+            For Each entry In entries
+                Dim e As ZipArchiveEntry = archive.CreateEntry(entry.Key)
+                If entry.Value IsNot Nothing Then
+                    Using w As New StreamWriter(e.Open())
+                        w.Write(entry.Value)
+                    End Using
+                End If
+            Next
+        End Using
+        Return zipPath
+    End Function
+
+    ' Closes each message box the wizard opens with the given answer, and keeps their titles.
+    Public Class Messages
+        Implements IDisposable
+        Public ReadOnly Titles As New List(Of String)
+        Private ReadOnly timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal answer As DialogResult)
+            AddHandler timer.Tick, Sub()
+                                       For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                           Titles.Add(box.Text)
+                                           box.DialogResult = answer
+                                       Next
+                                   End Sub
+            timer.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            timer.Dispose()
+        End Sub
+    End Class
+
     Public Sub Press(ByVal f As NUKEleus.Form1, ByVal text As String)
         f.Wizard1.Controls.OfType(Of Button)().First(Function(b) b.Text.Contains(text)).PerformClick()
         Application.DoEvents()

@@ -1,0 +1,103 @@
+Public Class ExtractTests
+
+    Private Shared ReadOnly AclLog As String = Path.Combine(Application.StartupPath, "SetACL.log")
+
+    ' Advanced install: the zip page, then the folder page, then the extract page.
+    Private Shared Function ToExtractPage(ByVal f As NUKEleus.Form1, ByVal folder As String) As String
+        f.rbAdvanced.Checked = True
+        f.Wizard1.SelectedPage = f.pageLocateZipFile
+        f.bfFileName.Text = PackageZip(True)
+        Press(f, "Next")
+        f.bfFolder.Text = folder
+        Press(f, "Next")
+        Return f.bfFolder.Text
+    End Function
+
+    <Fact>
+    Public Sub APackageZipTurnsNextOnAndAnyOtherZipIsRefused()
+        Using f = Open(), messages As New Messages(DialogResult.OK)
+            f.Wizard1.SelectedPage = f.pageLocateZipFile
+            f.pageLocateZipFile.AllowMoveNext = False
+            f.bfFileName.Text = PackageZip(False)
+            Assert.True(WaitFor(Function() messages.Titles.Count = 1))
+            Assert.Equal("Invalid Zip File", messages.Titles(0))
+            Assert.False(NextButton(f).Enabled)
+
+            f.bfFileName.Text = PackageZip(True)
+            Assert.True(NextButton(f).Enabled)
+            Press(f, "Next")
+            Assert.Same(f.pageExtractFiles, f.Wizard1.SelectedPage)
+            Assert.Equal(6, f.ProgressBar1.Maximum)
+            Assert.Single(messages.Titles)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LeavingTheFolderPageAddsTheBackslashAndCreatesTheFolder()
+        Dim folder As String = Path.Combine(NewFolder(), "site")
+        Using f = Open()
+            Assert.Equal(folder & "\", ToExtractPage(f, folder))
+            Assert.Same(f.pageExtractFiles, f.Wizard1.SelectedPage)
+            Assert.True(Directory.Exists(folder))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExtractWritesEveryEntryUnderTheFolderAndGrantsAccess()
+        Dim folder As String = NewFolder()
+        Using f = Open()
+            Dim chosen As String = ToExtractPage(f, folder)
+            f.pageExtractFiles.AllowMoveNext = False
+            f.btnExtract.PerformClick()
+            Assert.True(WaitFor(Function() NextButton(f).Enabled AndAlso File.Exists(AclLog) AndAlso File.ReadAllText(AclLog).Contains(chosen)))
+            Assert.Equal(f.ProgressBar1.Maximum, f.ProgressBar1.Value)
+            Assert.Equal("Extracting: DotNetNuke.sln", f.lblFile.Text)
+            Assert.Equal("binary", File.ReadAllText(Path.Combine(folder, "bin", "DotNetNuke.dll")))
+            Assert.True(File.Exists(Path.Combine(folder, "Web.Config")))
+            Assert.False(File.Exists(Path.Combine(folder, "..", "escape.txt")))
+            Assert.Contains(chosen & vbTab & "ASPNET" & vbTab & "full", File.ReadAllLines(AclLog))
+        End Using
+    End Sub
+
+    ' Extraction has ended when Pause and Cancel are off again.
+    Private Shared Function Extracted(ByVal f As NUKEleus.Form1) As Boolean
+        Return WaitFor(Function() Not f.btnPause.Enabled AndAlso f.ProgressBar1.Value = f.ProgressBar1.Maximum)
+    End Function
+
+    <Fact>
+    Public Sub PauseThenExtractResumesAndCancelThenExtractStartsAgain()
+        Using f = Open()
+            ToExtractPage(f, NewFolder())
+            f.btnExtract.PerformClick()
+            f.btnPause.PerformClick()
+            Threading.Thread.Sleep(300)
+            Assert.True(f.btnExtract.Enabled)
+            Assert.True(f.ProgressBar1.Value < f.ProgressBar1.Maximum)
+            f.btnExtract.PerformClick()
+            Assert.True(Extracted(f))
+
+            f.btnExtract.PerformClick()
+            f.btnCancel.PerformClick()
+            Assert.True(f.btnExtract.Enabled)
+            f.btnExtract.PerformClick()
+            Assert.True(Extracted(f))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ASetAclFailureIsReported()
+        Dim folder As String = NewFolder()
+        Dim f As New NUKEleus.Form1
+        ' Runs before the wizard's own handler: the folder is gone when SetACL looks for it.
+        AddHandler f.ThreadComplete, Sub() Directory.Delete(folder, True)
+        f.Show()
+        Using messages As New Messages(DialogResult.OK)
+            ToExtractPage(f, folder)
+            f.btnExtract.PerformClick()
+            Assert.True(WaitFor(Function() messages.Titles.Count = 1))
+            Assert.Equal("Error setting permissions", messages.Titles(0))
+        End Using
+        f.Dispose()
+    End Sub
+
+End Class
