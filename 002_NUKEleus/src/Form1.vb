@@ -195,10 +195,13 @@ Public Class Form1
             ' C:\DotNetNuke\ plus bin gives C:\DotNetNuke\bin.
             destPath = bfFolder.Text & IO.Path.GetDirectoryName(ze.Name)
             destName = IO.Path.GetFileName(ze.Name)
-            lblFile.Text = "Extracting: " & destName
             ' i starts at 1 and counts every entry, folders included, to match GetFileCount. At
-            ' the last entry it equals ProgressBar1.Maximum.
-            ProgressBar1.Value = i
+            ' the last entry it equals ProgressBar1.Maximum. The form's thread shows both: under
+            ' Mono, controls changed from this thread corrupt memory on a large archive.
+            Invoke(Sub()
+                       lblFile.Text = "Extracting: " & destName
+                       ProgressBar1.Value = i
+                   End Sub)
 
             Dim f As FileStream
 
