@@ -315,8 +315,8 @@ Public Class Form1
     ByVal Path As String, ByVal RootDir As Boolean)
 
         ' The Syntax of the AppIsolated schema property decides which AppCreate argument is used
-        ' and whether AspEnableParentPaths is set. When Syntax is BOOLEAN, the Else block does not
-        ' run, and only AllowMoveNext is set below.
+        ' and whether AspEnableParentPaths is set. When Syntax is BOOLEAN, AppCreate gets False
+        ' and AspEnableParentPaths is left unset.
         Dim iis As New DirectoryServices.DirectoryEntry("IIS://" & WebSite & "/Schema/AppIsolated")
 
         Dim bNetFourAndGreater As Boolean
@@ -324,6 +324,7 @@ Public Class Form1
             bNetFourAndGreater = True
         Else
             bNetFourAndGreater = False
+        End If
             iis.Dispose()
 
 
@@ -385,7 +386,6 @@ Public Class Form1
                 Vdir.Invoke("AppCreate", New Object() {1})
 
             End If
-        End If
 
         pageVirtualDirectory.AllowMoveNext = True
 

@@ -55,6 +55,22 @@ Public Module Wizard
         Return zipPath
     End Function
 
+    ' A metabase file for the IIS stand-in, which the wizard then uses; returns its path.
+    Public Function NewMetabase(ByVal syntax As String) As String
+        Dim metabase As String = Path.Combine(NewFolder(), "Metabase.txt")
+        File.WriteAllLines(metabase, {"[Schema/AppIsolated]", "Syntax=" & syntax, "[W3SVC/1/Root]", "SchemaClassName=IIsWebVirtualDir"})
+        Environment.SetEnvironmentVariable("IIS_METABASE", metabase)
+        Return metabase
+    End Function
+
+    ' The property lines of one virtual directory in a metabase file, or Nothing.
+    Public Function VirtualDirectory(ByVal metabase As String, ByVal name As String) As List(Of String)
+        Dim lines As List(Of String) = File.ReadAllLines(metabase).ToList()
+        Dim start As Integer = lines.IndexOf("[W3SVC/1/Root/" & name & "]")
+        If start < 0 Then Return Nothing
+        Return lines.Skip(start + 1).TakeWhile(Function(l) Not l.StartsWith("[")).ToList()
+    End Function
+
     ' Closes each message box the wizard opens with the given answer, and keeps their titles.
     Public Class Messages
         Implements IDisposable
@@ -99,15 +115,20 @@ Public Class WizardTests
     End Sub
 
     <Fact>
-    Public Sub QuickStartSkipsTheFolderPageBothWays()
+    Public Sub QuickStartSkipsTheFolderAndVirtualDirectoryPagesBothWays()
+        Dim metabase As String = NewMetabase("INTEGER")
         Using f = Open()
             f.Wizard1.SelectedPage = f.pageLocateZipFile
             f.pageLocateZipFile.AllowMoveNext = True
             Press(f, "Next")
             Assert.Same(f.pageExtractFiles, f.Wizard1.SelectedPage)
-            f.Wizard1.SelectedPage = f.pageDatabase
+            Press(f, "Next")
+            Assert.Same(f.pageDatabase, f.Wizard1.SelectedPage)
+            Assert.Contains("Path=C:\DotNetNuke\", VirtualDirectory(metabase, "DotNetNuke"))
             Press(f, "Back")
             Assert.Same(f.pageExtractFiles, f.Wizard1.SelectedPage)
+            Press(f, "Back")
+            Assert.Same(f.pageLocateZipFile, f.Wizard1.SelectedPage)
         End Using
     End Sub
 
