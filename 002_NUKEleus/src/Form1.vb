@@ -102,7 +102,7 @@ Public Class Form1
 
         Try
             SearchFor = "localhost/DotNetNuke"
-            ReplaceWith = txtServer.Text & "/" & bfFolder.Text
+            ReplaceWith = txtServerName.Text & "/" & txtVirutalDirectory.Text
 
             Dim DatReader As New System.IO.StreamReader(bfFolder.Text & "DotNetNuke.sln")
             SolutionFile = DatReader.ReadToEnd.Replace(SearchFor, ReplaceWith)
@@ -122,7 +122,7 @@ Public Class Form1
 
         Try
             SearchFor = "localhost/DotNetNuke"
-            ReplaceWith = txtServer.Text & "/" & bfFolder.Text
+            ReplaceWith = txtServerName.Text & "/" & txtVirutalDirectory.Text
 
             Dim DatReader As New System.IO.StreamReader(bfFolder.Text & "DotNetNuke.vbproj.webinfo")
             InfoFile = DatReader.ReadToEnd.Replace(SearchFor, ReplaceWith)

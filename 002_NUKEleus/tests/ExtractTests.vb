@@ -51,7 +51,7 @@ Public Class ExtractTests
             f.btnExtract.PerformClick()
             Assert.True(WaitFor(Function() NextButton(f).Enabled AndAlso File.Exists(AclLog) AndAlso File.ReadAllText(AclLog).Contains(chosen)))
             Assert.Equal(f.ProgressBar1.Maximum, f.ProgressBar1.Value)
-            Assert.Equal("Extracting: DotNetNuke.sln", f.lblFile.Text)
+            Assert.Equal("Extracting: DotNetNuke.vbproj.webinfo", f.lblFile.Text)
             Assert.Equal("binary", File.ReadAllText(Path.Combine(folder, "bin", "DotNetNuke.dll")))
             Assert.True(File.Exists(Path.Combine(folder, "Web.Config")))
             Assert.False(File.Exists(Path.Combine(folder, "..", "escape.txt")))

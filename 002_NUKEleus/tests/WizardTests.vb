@@ -31,17 +31,20 @@ Public Module Wizard
         Return folder
     End Function
 
+    ' The files of a package that the wizard rewrites, as a package holds them.
+    Public ReadOnly PackageFiles As New Dictionary(Of String, String) From {
+        {"Web.Config", "<add key=""SiteSqlServer"" value=""Server=(local);Database=DotNetNuke;uid=;pwd=;"" />"},
+        {"DotNetNuke.sln", "Project(""http://localhost/DotNetNuke/DotNetNuke.vbproj"")"},
+        {"DotNetNuke.vbproj.webinfo", "<Web URLPath = ""http://localhost/DotNetNuke/DotNetNuke.vbproj"" />"}}
+
     ' A package zip as the wizard expects one: DotNetNuke.sln at the root, config files, a
     ' subfolder, and an entry that climbs out of the install folder.
     Public Function PackageZip(ByVal withSolution As Boolean) As String
         Dim zipPath As String = Path.Combine(NewFolder(), "package.zip")
-        Dim entries As New Dictionary(Of String, String) From {
-            {"Web.Config", "<add key=""SiteSqlServer"" value=""Server=(local);Database=DotNetNuke;uid=;pwd=;"" />"},
-            {"DotNetNuke.vbproj.webinfo", "<Web URLPath = ""http://localhost/DotNetNuke/DotNetNuke.vbproj"" />"},
-            {"bin/", Nothing},
-            {"bin/DotNetNuke.dll", "binary"},
-            {"../escape.txt", "outside"}}
-        If withSolution Then entries.Add("DotNetNuke.sln", "Project(""http://localhost/DotNetNuke/DotNetNuke.vbproj"")")
+        Dim entries As New Dictionary(Of String, String) From {{"bin/", Nothing}, {"bin/DotNetNuke.dll", "binary"}, {"../escape.txt", "outside"}}
+        For Each p In PackageFiles
+            If withSolution OrElse p.Key <> "DotNetNuke.sln" Then entries.Add(p.Key, p.Value)
+        Next
         Using archive As New ZipArchive(File.Create(zipPath), ZipArchiveMode.Create)
             For Each entry In entries
                 Dim e As ZipArchiveEntry = archive.CreateEntry(entry.Key)
@@ -99,6 +102,27 @@ Public Module Wizard
 End Module
 
 Public Class WizardTests
+
+    <Fact>
+    Public Sub OpensOnTheIntroductionPageWithBannerAndMarginImages()
+        Using f = Open()
+            Assert.Same(f.IntroductionPage1, f.Wizard1.SelectedPage)
+            Assert.NotNull(f.Wizard1.BannerImage)
+            Assert.NotNull(f.Wizard1.MarginImage)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FinishWithoutLaunchAndCancelCloseTheWizard()
+        Using f = Open(), g = Open()
+            f.Wizard1.SelectedPage = f.FinishPage1
+            f.chkLaunch.Checked = False
+            Press(f, "Finish")
+            Assert.True(f.IsDisposed)
+            Press(g, "Cancel")
+            Assert.True(g.IsDisposed)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub LicencePageShowsTheRtfAndNextWaitsForTheTick()
