@@ -33,9 +33,12 @@ Public Class ExtractTests
     End Sub
 
     <Fact>
-    Public Sub LeavingTheFolderPageAddsTheBackslashAndCreatesTheFolder()
+    Public Sub LeavingTheFolderPageAddsTheBackslashAndCreatesTheFolderOrGoesBack()
         Dim folder As String = Path.Combine(NewFolder(), "site")
-        Using f = Open()
+        Using f = Open(), messages As New Messages(DialogResult.OK)
+            ToExtractPage(f, Path.Combine(PackageZip(True), "site"))
+            Assert.Equal({"Error Creating Folder"}, messages.Titles)
+            Assert.Same(f.pageLocateZipFile, f.Wizard1.SelectedPage)
             Assert.Equal(folder & "\", ToExtractPage(f, folder))
             Assert.Same(f.pageExtractFiles, f.Wizard1.SelectedPage)
             Assert.True(Directory.Exists(folder))
