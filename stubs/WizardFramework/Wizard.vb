@@ -95,15 +95,16 @@ Namespace Divelements.WizardFramework
             If _selectedPage Is Nothing Then Return
             Dim g As Graphics = e.Graphics
             Dim bottom As Integer = ClientSize.Height - 48
-            Using bold As New Font(Font.FontFamily, 12, FontStyle.Bold)
-                If TypeOf _selectedPage Is TextPage Then
+            Dim isTextPage As Boolean = TypeOf _selectedPage Is TextPage
+            Using title As New Font(Font.FontFamily, If(isTextPage, 12, Font.Size), FontStyle.Bold)
+                If isTextPage Then
                     g.FillRectangle(SystemBrushes.Window, 0, 0, ClientSize.Width, bottom)
                     If MarginImage IsNot Nothing Then g.DrawImage(MarginImage, 0, 0, 164, bottom)
-                    g.DrawString(_selectedPage.Text, bold, SystemBrushes.WindowText, New RectangleF(177, 12, ClientSize.Width - 190, 50))
+                    g.DrawString(_selectedPage.Text, title, SystemBrushes.WindowText, New RectangleF(177, 12, ClientSize.Width - 190, 50))
                 Else
                     g.FillRectangle(SystemBrushes.Window, 0, 0, ClientSize.Width, 64)
                     If BannerImage IsNot Nothing Then g.DrawImage(BannerImage, ClientSize.Width - 60, 8, 48, 48)
-                    g.DrawString(_selectedPage.Text, New Font(Font, FontStyle.Bold), SystemBrushes.WindowText, 16, 12)
+                    g.DrawString(_selectedPage.Text, title, SystemBrushes.WindowText, 16, 12)
                     g.DrawString(_selectedPage.Description, Font, SystemBrushes.WindowText, 32, 32)
                     g.DrawLine(SystemPens.ControlDark, 0, 64, ClientSize.Width, 64)
                 End If
