@@ -337,14 +337,14 @@ namespace BrowseField
 			}
 		}
 
-		[ Category("Behavior"), Description("Specifies the type of search to be done, file or folder."), DefaultValue(BrowseTypes.File) ]public BrowseTypes BrowseType {
+		[ Category("Behavior"), Description("Specifies the type of search to be done, file or folder."), DefaultValue(BrowseTypes.Folder) ]public BrowseTypes BrowseType {
 			get { return _BrowseType; }
 			set { _BrowseType = value; }
 		}
 
 		[ Category("Appearance"), Description("If a path to a file is selected, this returns only the file name."), DefaultValue("") ]public string FileName {
 			get {
-				if (_BrowseType == BrowseTypes.File & Text.IndexOf("\\") > -1) {
+				if (_BrowseType == BrowseTypes.File) {
 					return Text.Substring(Text.LastIndexOf("\\") + 1);
 				} else {
 					return "";

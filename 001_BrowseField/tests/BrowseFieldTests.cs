@@ -95,6 +95,8 @@ public class BrowseFieldTests : IDisposable
 	public void FilenameOnlyAndFileNameKeepTheNameInFileModeOnly()
 	{
 		field.BrowseType = BF.BrowseTypes.File;
+		// The designer keeps a value that differs from the one a new field has.
+		Assert.True(System.ComponentModel.TypeDescriptor.GetProperties(field)["BrowseType"].ShouldSerializeValue(field));
 		field.Text = @"C:\Downloads\package.zip";
 		Assert.Equal("package.zip", field.FileName);
 		field.FilenameOnly = true;
