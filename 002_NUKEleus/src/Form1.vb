@@ -52,6 +52,7 @@ Public Class Form1
 
 
         Catch ex As Exception
+            If Not IsNothing(cn) Then cn.Close()
             Dim msg As MsgBoxResult
             ' Continuing is offered because the database may already exist. Only Yes unlocks Next.
             msg = MsgBox("Failed to create database. Please verify the login and permissions. This may be because the database already exists. Would you like to continue anyway?", MsgBoxStyle.YesNo, "Error Creating Database")
@@ -79,7 +80,7 @@ Public Class Form1
             If chkIntegrated.Checked Then
                 SqlString = "<add key=""SiteSqlServer"" value=""Data Source=" & txtServer.Text & ";Initial Catalog=" & txtDatabase.Text & ";Integrated Security=SSPI;"" />"
             Else
-                SqlString = "<add key=""SiteSqlServer"" value=""Server=" & txtServer.Text & ";Database=" & txtDatabase.Text & ";uid=" & txtLogin.Text & ";pwd=" & txtPassword.Text & ";"" />"
+                SqlString = "<add key=""SiteSqlServer"" value=""Server=" & txtServer.Text & ";Database=" & txtDatabase.Text & ";uid=" & txtLogin.Text & ";pwd=" & System.Security.SecurityElement.Escape(txtPassword.Text) & ";"" />"
             End If
 
             Dim DatReader As New System.IO.StreamReader(bfFolder.Text & "Web.Config")
@@ -139,9 +140,9 @@ Public Class Form1
     Private Sub BuildConnString()
 
         If chkIntegrated.Checked Then
-            lblConnString.Text = "Data Source=" & txtServer.Text & ";Initial Catalog=" & txtDatabase.Text & ";Integrated Security=SSPI;"
+            lblConnString.Text = "Data Source=" & txtServer.Text & ";Integrated Security=SSPI;"
         Else
-            ' This form has no Database key. The connection opens the login's default database,
+            ' Neither form has a Database key. The connection opens the login's default database,
             ' where CREATE DATABASE runs.
             lblConnString.Text = "Server=" & txtServer.Text & ";uid=" & txtLogin.Text & ";pwd=" & txtPassword.Text & ";"
         End If
@@ -158,6 +159,7 @@ Public Class Form1
             GetFileCount += 1
             ze = z.GetNextEntry
         Loop
+        z.Close()
     End Function
 
     Private Sub Unzip()
@@ -167,85 +169,91 @@ Public Class Form1
         Dim ze As Zip.ZipEntry
         z = New Zip.ZipInputStream(File.OpenRead(bfFileName.Text))
 
-        ' The base folder is resolved to an absolute path ending in a separator, so the prefix
-        ' test in IsUnderFolder cannot match a sibling. With base C:\DotNetNuke\, a folder
-        ' C:\DotNetNukeOld\ does not match. An empty folder falls back to the current directory.
-        Dim baseFull As String = IO.Path.GetFullPath(If(bfFolder.Text = "", ".", bfFolder.Text))
-        If Not baseFull.EndsWith(IO.Path.DirectorySeparatorChar) Then
-            baseFull &= IO.Path.DirectorySeparatorChar
-        End If
+        Try
+            ' The base folder is resolved to an absolute path ending in a separator, so the prefix
+            ' test in IsUnderFolder cannot match a sibling. With base C:\DotNetNuke\, a folder
+            ' C:\DotNetNukeOld\ does not match. An empty folder falls back to the current directory.
+            Dim baseFull As String = IO.Path.GetFullPath(If(bfFolder.Text = "", ".", bfFolder.Text))
+            If Not baseFull.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                baseFull &= IO.Path.DirectorySeparatorChar
+            End If
 
-        i = 1
+            i = 1
 
-        ze = z.GetNextEntry
+            ze = z.GetNextEntry
 
-        While Not IsNothing(ze)
+            While Not IsNothing(ze)
 
-            Dim buffer() As Byte
-            Dim size As Integer
-            Dim destPath, destName As String
+                Dim buffer() As Byte
+                Dim size As Integer
+                Dim destPath, destName As String
 
-            size = 2048
-            ' ReDim takes an upper bound, so this buffer holds 2049 bytes. Reads go by
-            ' buffer.Length, not by size.
-            ReDim buffer(size)
+                size = 2048
+                ' ReDim takes an upper bound, so this buffer holds 2049 bytes. Reads go by
+                ' buffer.Length, not by size.
+                ReDim buffer(size)
 
-            ' bfFolder.Text is joined directly to the entry folder. This relies on the trailing
-            ' backslash added on the folder page or present in the default. For example,
-            ' C:\DotNetNuke\ plus bin gives C:\DotNetNuke\bin.
-            destPath = bfFolder.Text & IO.Path.GetDirectoryName(ze.Name)
-            destName = IO.Path.GetFileName(ze.Name)
-            ' i starts at 1 and counts every entry, folders included, to match GetFileCount. At
-            ' the last entry it equals ProgressBar1.Maximum. The form's thread shows both: under
-            ' Mono, controls changed from this thread corrupt memory on a large archive.
-            Invoke(Sub()
-                       lblFile.Text = "Extracting: " & destName
-                       ProgressBar1.Value = i
-                   End Sub)
+                ' bfFolder.Text is joined directly to the entry folder. This relies on the trailing
+                ' backslash added on the folder page or present in the default. For example,
+                ' C:\DotNetNuke\ plus bin gives C:\DotNetNuke\bin.
+                destPath = bfFolder.Text & IO.Path.GetDirectoryName(ze.Name)
+                destName = IO.Path.GetFileName(ze.Name)
+                ' i starts at 1 and counts every entry, folders included, to match GetFileCount. At
+                ' the last entry it equals ProgressBar1.Maximum. The form's thread shows both: under
+                ' Mono, controls changed from this thread corrupt memory on a large archive.
+                Invoke(Sub()
+                           lblFile.Text = "Extracting: " & destName
+                           ProgressBar1.Value = i
+                       End Sub)
 
-            Dim f As FileStream
+                Dim f As FileStream
 
-            ' An entry is written only if its folder, and its file when it has one, resolve under
-            ' the base folder. Other entries are skipped without a message, but they still advance
-            ' the progress count. Folder-only entries have an empty destName and are checked on
-            ' the path alone.
-            If IsUnderFolder(baseFull, destPath) AndAlso (destName = "" OrElse IsUnderFolder(baseFull, destPath & "\" & destName)) Then
+                ' An entry is written only if its folder, and its file when it has one, resolve under
+                ' the base folder. Other entries are skipped without a message, but they still advance
+                ' the progress count. Folder-only entries have an empty destName and are checked on
+                ' the path alone.
+                If IsUnderFolder(baseFull, destPath) AndAlso (destName = "" OrElse IsUnderFolder(baseFull, destPath & "\" & destName)) Then
 
-                IO.Directory.CreateDirectory(destPath)
+                    IO.Directory.CreateDirectory(destPath)
 
-                If destName <> "" Then
+                    If destName <> "" Then
 
-                    ' File.Create replaces an existing file, so earlier files in the folder are
-                    ' overwritten.
-                    f = File.Create(destPath & "\" & destName)
+                        ' File.Create replaces an existing file, so earlier files in the folder are
+                        ' overwritten.
+                        f = File.Create(destPath & "\" & destName)
 
-                    ' Read returns 0 at the end of the current entry, which ends the copy for that
-                    ' file.
-                    Do
-                        size = z.Read(buffer, 0, buffer.Length)
-                        If size > 0 Then
-                            f.Write(buffer, 0, size)
-                        Else
-                            Exit Do
-                        End If
-                    Loop
+                        ' Read returns 0 at the end of the current entry, which ends the copy for that
+                        ' file.
+                        Try
+                            Do
+                                size = z.Read(buffer, 0, buffer.Length)
+                                If size > 0 Then
+                                    f.Write(buffer, 0, size)
+                                Else
+                                    Exit Do
+                                End If
+                            Loop
+                        Finally
+                            ' Closed here also when Cancel aborts the thread mid-file.
+                            f.Close()
+                        End Try
 
-                    f.Close()
+                    End If
 
                 End If
 
-            End If
+                i += 1
+                ze = z.GetNextEntry
 
-            i += 1
-            ze = z.GetNextEntry
+            End While
+        Finally
+            ' Closed here also when Cancel aborts the thread.
+            z.Close()
+        End Try
 
-        End While
-
-        z.Close()
-
-        ' UnzipComplete is attached in Form1_Load and runs synchronously on the thread that raises
-        ' this event.
-        RaiseEvent ThreadComplete()
+        ' UnzipComplete is attached in Form1_Load. The event is raised on the form's thread, which
+        ' UnzipComplete waits on until SetACL has finished.
+        Invoke(Sub() RaiseEvent ThreadComplete())
 
     End Sub
 
@@ -432,7 +440,7 @@ Public Class Form1
                 Do While Not IsNothing(ze)
                     ' A DotNetNuke.sln entry at the archive root marks the file as a package. The
                     ' search stops at the first match. FileCount comes from a second full pass
-                    ' over the archive. If there is no match, Next stays disabled.
+                    ' over the archive. If there is no match, Next is turned off.
                     If ze.Name.ToString() = "DotNetNuke.sln" Then
                         pageLocateZipFile.AllowMoveNext = True
                         FileCount = GetFileCount()
@@ -441,7 +449,9 @@ Public Class Form1
                     End If
                     ze = z.GetNextEntry
                 Loop
+                z.Close()
                 If Not ValidZip Then
+                    pageLocateZipFile.AllowMoveNext = False
                     MsgBox("This does not appear to be a DotNetNuke zip file", MsgBoxStyle.Critical, "Invalid Zip File")
                 End If
 

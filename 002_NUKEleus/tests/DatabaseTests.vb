@@ -59,7 +59,7 @@ Public Class DatabaseTests
             Assert.Equal("Server=db1;uid=user;pwd=pw;", f.lblConnString.Text)
             f.chkIntegrated.Checked = True
             f.txtDatabase.Text = "Portal"
-            Assert.Equal("Data Source=db1;Initial Catalog=Portal;Integrated Security=SSPI;", f.lblConnString.Text)
+            Assert.Equal("Data Source=db1;Integrated Security=SSPI;", f.lblConnString.Text)
         End Using
     End Sub
 

@@ -3,10 +3,10 @@ Public Class ExtractTests
     Private Shared ReadOnly AclLog As String = Path.Combine(Application.StartupPath, "SetACL.log")
 
     ' Advanced install: the zip page, then the folder page, then the extract page.
-    Private Shared Function ToExtractPage(ByVal f As NUKEleus.Form1, ByVal folder As String) As String
+    Private Shared Function ToExtractPage(ByVal f As NUKEleus.Form1, ByVal folder As String, Optional ByVal zip As String = Nothing) As String
         f.rbAdvanced.Checked = True
         f.Wizard1.SelectedPage = f.pageLocateZipFile
-        f.bfFileName.Text = PackageZip(True)
+        f.bfFileName.Text = If(zip, PackageZip(True))
         Press(f, "Next")
         f.bfFolder.Text = folder
         Press(f, "Next")
@@ -50,9 +50,12 @@ Public Class ExtractTests
         Dim folder As String = NewFolder()
         Using f = Open()
             Dim chosen As String = ToExtractPage(f, folder)
+            Dim onFormThread As Boolean
+            AddHandler f.ThreadComplete, Sub() onFormThread = Not f.InvokeRequired
             f.pageExtractFiles.AllowMoveNext = False
             f.btnExtract.PerformClick()
             Assert.True(WaitFor(Function() NextButton(f).Enabled AndAlso File.Exists(AclLog) AndAlso File.ReadAllText(AclLog).Contains(chosen)))
+            Assert.True(onFormThread)
             Assert.Equal(f.ProgressBar1.Maximum, f.ProgressBar1.Value)
             Assert.Equal("Extracting: DotNetNuke.vbproj.webinfo", f.lblFile.Text)
             Assert.Equal("binary", File.ReadAllText(Path.Combine(folder, "bin", "DotNetNuke.dll")))
@@ -85,6 +88,33 @@ Public Class ExtractTests
             f.btnExtract.PerformClick()
             Assert.True(Extracted(f))
         End Using
+    End Sub
+
+    ' True when no stream in this process holds the file open.
+    Private Shared Function Released(ByVal file As String) As Boolean
+        Try
+            IO.File.Open(file, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Close()
+            Return True
+        Catch ex As IOException
+            Return False
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub CancelMidFileReleasesTheFileAndTheZip()
+        Dim folder As String = NewFolder()
+        Dim zip As String = PackageZip(True)
+        Using archive As New ZipArchive(File.Open(zip, FileMode.Open), ZipArchiveMode.Update), big As Stream = archive.CreateEntry("big.bin").Open()
+            big.Write(New Byte(99999999) {}, 0, 100000000)
+        End Using
+        Using f = Open()
+            ToExtractPage(f, folder, zip)
+            f.btnExtract.PerformClick()
+            Assert.True(WaitFor(Function() File.Exists(Path.Combine(folder, "big.bin"))))
+            f.btnCancel.PerformClick()
+            Assert.True(WaitFor(Function() Released(Path.Combine(folder, "big.bin")) AndAlso Released(zip)))
+        End Using
+        Directory.Delete(folder, True)
     End Sub
 
     <Fact>
