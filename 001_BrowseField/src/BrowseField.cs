@@ -444,12 +444,7 @@ namespace BrowseField
 		}
 
 		[ Browsable(false), Category("Appearance"), Description("The currently selected text."), DefaultValue("") ]public new string SelectedText {
-			get {
-				object SelectedText = null;
-				if (TextBox1.SelectedText != null)
-					SelectedText = TextBox1.SelectedText;
-				return (string)SelectedText;
-			}
+			get { return TextBox1.SelectedText; }
 			set {
 				if (value != null)
 					TextBox1.SelectedText = value;
@@ -634,7 +629,7 @@ namespace BrowseField
 		private void TextBox1_DragDrop(object sender, DragEventArgs e)
 		{
 			//Returns the location of where item/text was dragged
-			string[] strArr = (string[])e.Data.GetData("FileDrop", false);
+			string[] strArr = (string[])e.Data.GetData(DataFormats.FileDrop, false);
 
 			foreach (string strFilePath in strArr) {
 				TextBox1.Text = strFilePath;
