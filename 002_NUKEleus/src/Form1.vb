@@ -327,11 +327,11 @@ Public Class Form1
         ' and AspEnableParentPaths is left unset.
         Dim iis As New DirectoryServices.DirectoryEntry("IIS://" & WebSite & "/Schema/AppIsolated")
 
-        Dim bNetFourAndGreater As Boolean
+        Dim bAppIsolatedIsBoolean As Boolean
         If iis.Properties("Syntax").Value.ToString().ToUpper() = "BOOLEAN" Then
-            bNetFourAndGreater = True
+            bAppIsolatedIsBoolean = True
         Else
-            bNetFourAndGreater = False
+            bAppIsolatedIsBoolean = False
         End If
             iis.Dispose()
 
@@ -381,14 +381,14 @@ Public Class Form1
             'Help it turn into an Application
             Vdir.Properties("Path")(0) = Path
             Vdir.Properties("AppFriendlyName")(0) = VDirName
-            If Not bNetFourAndGreater Then
+            If Not bAppIsolatedIsBoolean Then
                 Vdir.Properties("AspEnableParentPaths")(0) = True
             End If
             ' Properties are committed first, so the node exists before AppCreate is invoked on
             ' it.
             Vdir.CommitChanges()
 
-            If bNetFourAndGreater Then
+            If bAppIsolatedIsBoolean Then
                 Vdir.Invoke("AppCreate", New Object() {False})
             Else
                 Vdir.Invoke("AppCreate", New Object() {1})
