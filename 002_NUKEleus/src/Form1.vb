@@ -441,7 +441,7 @@ Public Class Form1
                     ' A DotNetNuke.sln entry at the archive root marks the file as a package. The
                     ' search stops at the first match. FileCount comes from a second full pass
                     ' over the archive. If there is no match, Next is turned off.
-                    If ze.Name.ToString() = "DotNetNuke.sln" Then
+                    If ze.Name = "DotNetNuke.sln" Then
                         pageLocateZipFile.AllowMoveNext = True
                         FileCount = GetFileCount()
                         ValidZip = True
