@@ -333,67 +333,67 @@ Public Class Form1
         Else
             bAppIsolatedIsBoolean = False
         End If
-            iis.Dispose()
+        iis.Dispose()
 
 
-            'Use the Web
-            Dim deParent As New DirectoryServices.DirectoryEntry("IIS://" & WebSite & "/W3SVC/1/Root")
+        'Use the Web
+        Dim deParent As New DirectoryServices.DirectoryEntry("IIS://" & WebSite & "/W3SVC/1/Root")
 
-            'Try to delete the virtual directory starting from the 'Web... 
-            Dim deChild As DirectoryServices.DirectoryEntry
-            ' Any existing child with the same name is deleted before Children.Add is called. A
-            ' failed delete is reported, and the loop goes on.
-            For Each deChild In deParent.Children
-                If deChild.Name = VDirName Then
-                    Try
-                        'Snip it off at the knees so there
-                        deParent.Invoke("Delete", New String() {deChild.SchemaClassName, VDirName})
-                        deParent.CommitChanges()
-                    Catch ex As Exception
-                        MsgBox("Error deleting existing VDir:" & ex.Message, MsgBoxStyle.Critical, "Error Deleting VDir")
-                    End Try
-                End If
-            Next
-
-            Dim Vdir As DirectoryServices.DirectoryEntry
-            ' With RootDir set, the site root itself is configured instead of a new child. Every
-            ' call shown passes False.
-            If Not RootDir Then
-                'And create a new Virtual Directory node 
-                Vdir = deParent.Children.Add(VDirName, "IIsWebVirtualDir")
-            Else
-                Vdir = deParent
+        'Try to delete the virtual directory starting from the 'Web... 
+        Dim deChild As DirectoryServices.DirectoryEntry
+        ' Any existing child with the same name is deleted before Children.Add is called. A
+        ' failed delete is reported, and the loop goes on.
+        For Each deChild In deParent.Children
+            If deChild.Name = VDirName Then
+                Try
+                    'Snip it off at the knees so there
+                    deParent.Invoke("Delete", New String() {deChild.SchemaClassName, VDirName})
+                    deParent.CommitChanges()
+                Catch ex As Exception
+                    MsgBox("Error deleting existing VDir:" & ex.Message, MsgBoxStyle.Critical, "Error Deleting VDir")
+                End Try
             End If
+        Next
 
-            'Give it a few properties
-            'Change for Permissions, whatever you feel like
+        Dim Vdir As DirectoryServices.DirectoryEntry
+        ' With RootDir set, the site root itself is configured instead of a new child. Every
+        ' call shown passes False.
+        If Not RootDir Then
+            'And create a new Virtual Directory node 
+            Vdir = deParent.Children.Add(VDirName, "IIsWebVirtualDir")
+        Else
+            Vdir = deParent
+        End If
 
-            Vdir.Properties("AccessRead")(0) = True
-            Vdir.Properties("AccessExecute")(0) = True
-            Vdir.Properties("AccessWrite")(0) = False
-            Vdir.Properties("AccessScript")(0) = True
+        'Give it a few properties
+        'Change for Permissions, whatever you feel like
 
-            Vdir.Properties("AuthNTLM")(0) = True
-            Vdir.Properties("EnableDefaultDoc")(0) = True
-            Vdir.Properties("EnableDirBrowsing")(0) = False
-            Vdir.Properties("DefaultDoc")(0) = "default.htm,default.aspx,default.asp"
+        Vdir.Properties("AccessRead")(0) = True
+        Vdir.Properties("AccessExecute")(0) = True
+        Vdir.Properties("AccessWrite")(0) = False
+        Vdir.Properties("AccessScript")(0) = True
 
-            'Help it turn into an Application
-            Vdir.Properties("Path")(0) = Path
-            Vdir.Properties("AppFriendlyName")(0) = VDirName
-            If Not bAppIsolatedIsBoolean Then
-                Vdir.Properties("AspEnableParentPaths")(0) = True
-            End If
-            ' Properties are committed first, so the node exists before AppCreate is invoked on
-            ' it.
-            Vdir.CommitChanges()
+        Vdir.Properties("AuthNTLM")(0) = True
+        Vdir.Properties("EnableDefaultDoc")(0) = True
+        Vdir.Properties("EnableDirBrowsing")(0) = False
+        Vdir.Properties("DefaultDoc")(0) = "default.htm,default.aspx,default.asp"
 
-            If bAppIsolatedIsBoolean Then
-                Vdir.Invoke("AppCreate", New Object() {False})
-            Else
-                Vdir.Invoke("AppCreate", New Object() {1})
+        'Help it turn into an Application
+        Vdir.Properties("Path")(0) = Path
+        Vdir.Properties("AppFriendlyName")(0) = VDirName
+        If Not bAppIsolatedIsBoolean Then
+            Vdir.Properties("AspEnableParentPaths")(0) = True
+        End If
+        ' Properties are committed first, so the node exists before AppCreate is invoked on
+        ' it.
+        Vdir.CommitChanges()
 
-            End If
+        If bAppIsolatedIsBoolean Then
+            Vdir.Invoke("AppCreate", New Object() {False})
+        Else
+            Vdir.Invoke("AppCreate", New Object() {1})
+
+        End If
 
         pageVirtualDirectory.AllowMoveNext = True
 
